@@ -65,6 +65,10 @@ Public Class ProgrammaTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Lista, {EventArgs.Empty})
     End Sub
 
+    Private Shared Function Voci(ByVal Lista As ListBox) As String()
+        Return Lista.Items.Cast(Of String)().ToArray()
+    End Function
+
     Private Shared Function Selezionati(ByVal Lista As ListBox) As String()
         Return Lista.SelectedItems.Cast(Of String)().ToArray()
     End Function
@@ -96,7 +100,7 @@ Public Class ProgrammaTests
         File.WriteAllText(Path.Combine(Download, "DUE.PNG"), "")
         Avvia()
         Assert.Equal(Cartella & "\RISORSE\DOWNLOAD", Sul(Function() Principale.Label1.Text))
-        Assert.Equal({"DUE.PNG", "UNO.EMP"}, Sul(Function() Principale.ListBox1.Items.Cast(Of String)().ToArray()))
+        Assert.Equal({"DUE.PNG", "UNO.EMP"}, Sul(Function() Voci(Principale.ListBox1)))
     End Sub
 
     <Fact>
@@ -104,7 +108,7 @@ Public Class ProgrammaTests
         Directory.CreateDirectory(Path.Combine(Cartella, "TEMP"))
         File.WriteAllText(Path.Combine(Cartella, "TEMP", "ARCHIVIOESTRATTI.TXT"), "VECCHIO Elenco" & vbCrLf)
         Dim Archivio As Form2 = ApriArchivio()
-        Assert.Equal({"..\EVASIONE Fuori da TEMP", "ARCH2019 Estratti 2019", "ARCH2020 Estratti 2020"}, Sul(Function() Archivio.ListBox1.Items.Cast(Of String)().ToArray()))
+        Assert.Equal({"..\EVASIONE Fuori da TEMP", "ARCH2019 Estratti 2019", "ARCH2020 Estratti 2020"}, Sul(Function() Voci(Archivio.ListBox1)))
     End Sub
 
     <Fact>
@@ -112,7 +116,7 @@ Public Class ProgrammaTests
         Dim Archivio As Form2 = ScegliArchivio("ARCH2019 Estratti 2019")
         Assert.Equal(6, Sul(Function() Archivio.ListBox2.Items.Count))
         Assert.Equal("Estratti Trovati 3", Sul(Function() Archivio.Label2.Text))
-        Assert.Equal({"A462SEZA", "B157SEZB"}, Sul(Function() Archivio.ListBox3.Items.Cast(Of String)().ToArray()))
+        Assert.Equal({"A462SEZA", "B157SEZB"}, Sul(Function() Voci(Archivio.ListBox3)))
     End Sub
 
     <Fact>
@@ -156,7 +160,7 @@ Public Class ProgrammaTests
         Assert.Equal(File.ReadAllBytes(Path.Combine(Dati, "ARCHIVIOESTRATTI", "A4", "A462SEZA_F02_P7.PNG")), File.ReadAllBytes(Path.Combine(Download, "A462SEZA_F02_P7.PNG")))
         Assert.True(Sul(Function() Archivio.IsDisposed))
         Assert.Equal(Cartella & "\RISORSE\DOWNLOAD", Sul(Function() Principale.Label1.Text))
-        Assert.Equal(Salvati, Sul(Function() Principale.ListBox1.Items.Cast(Of String)().ToArray()))
+        Assert.Equal(Salvati, Sul(Function() Voci(Principale.ListBox1)))
     End Sub
 
     <Fact>
@@ -167,7 +171,7 @@ Public Class ProgrammaTests
         Fai(AddressOf Archivio.ToolStripButton1.PerformClick)
         Assert.False(File.Exists(Path.Combine(Cartella, "TEMP", "ARCHIVIOESTRATTI.TXT")))
         Assert.Empty(Directory.GetFiles(Path.Combine(Cartella, "ARCHIVIOESTRATTI")))
-        Assert.Contains("NUOVO.EMP", Sul(Function() Principale.ListBox1.Items.Cast(Of String)().ToArray()))
+        Assert.Contains("NUOVO.EMP", Sul(Function() Voci(Principale.ListBox1)))
         Assert.True(Sul(Function() Archivio.IsDisposed AndAlso Principale.Enabled))
     End Sub
 
