@@ -60,9 +60,7 @@ Public Class Form2
         If Dir(FileLocale, vbNormal) <> "" Then Kill(FileLocale)
         Call DownLoadDiretto()
 
-        Dim NomeFile As String
-        NomeFile = Direttorio(0)
-        Linee = My.Computer.FileSystem.ReadAllText(CartellaOK_Geo & "\TEMP\" & NomeFile & ".TXT")
+        Linee = My.Computer.FileSystem.ReadAllText(CartellaOK_Geo & "\TEMP\" & Direttorio(0) & ".TXT")
         Direttorio = Split(Linee, vbCrLf)
         For indice = 0 To UBound(Direttorio) - 1
             ListBox2.Items.Add(Direttorio(indice))
